@@ -1,0 +1,8 @@
+using System.Windows;
+
+namespace Watch
+{
+    public partial class App : Application
+    {
+    }
+}
