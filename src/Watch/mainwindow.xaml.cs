@@ -106,7 +106,7 @@ namespace Watch
 
         private void Camera_MouseDown(object sender, MouseButtonEventArgs e)
         {
-           
+            Process.Start(@"microsoft.windows.camera:");
         }
 
         private void Weather_MouseDown(object sender, MouseButtonEventArgs e)
