@@ -116,9 +116,9 @@ namespace Watch
           
         }
 
-        private void Window_StateChanged(object sender, EventArgs e)
+        private async void Window_StateChanged(object sender, EventArgs e)
         {
-            Thread.Sleep(1000);
+            await System.Threading.Tasks.Task.Delay(1000);
         }
 
         private void Time_MouseDown(object sender, MouseButtonEventArgs e)
