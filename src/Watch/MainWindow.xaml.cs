@@ -42,13 +42,13 @@ namespace Watch
         {
         }
 
-        private void Label_Loaded(object sender, RoutedEventArgs e)
+        private void TimeLabel_Loaded(object sender, RoutedEventArgs e)
         {
             // Set at load so the label doesn't show its placeholder until the first tick.
             TimeLabel.Content = DateTime.Now.ToShortTimeString();
         }
 
-        private void Ellipse_MouseDown(object sender, MouseButtonEventArgs e)
+        private void Photos_MouseDown(object sender, MouseButtonEventArgs e)
         {
             Process.Start("ms-photos://");
         }
@@ -58,7 +58,7 @@ namespace Watch
             Monthlabel.Content = DateTime.Now.Month;
         }
 
-        private void DayLabel_Loaded_1(object sender, RoutedEventArgs e)
+        private void DayLabel_Loaded(object sender, RoutedEventArgs e)
         {
             DayLabel.Content = DateTime.Now.Day;
         }
@@ -126,7 +126,7 @@ namespace Watch
             Process.Start("ms-clock://");
         }
 
-        private void Time1_Copy3_MouseDown(object sender, MouseButtonEventArgs e)
+        private void Vk_MouseDown(object sender, MouseButtonEventArgs e)
         {
             Process.Start(@"https://vk.com/im");
         }
