@@ -43,7 +43,7 @@ Public Class Form1
         ' drawn like 75.
         hourAng = 30 * Now.TimeOfDay.TotalHours
         ' Whole minutes only, so this hand jumps once a minute.
-        minAng = 6 * (Now.TimeOfDay.Minutes)
+        minAng = 6 * Now.TimeOfDay.Minutes
         secAng = 6 * Now.TimeOfDay.Seconds
 
         Dim secMat As New Drawing2D.Matrix

@@ -1,12 +1,9 @@
 using System;
 using System.Diagnostics;
-using System.Resources;
-using System.Runtime.CompilerServices;
 using System.Windows;
-using System.Windows.Controls;
 using System.Windows.Input;
 using System.Windows.Threading;
-using System.Threading;
+using System.Threading.Tasks;
 
 namespace Watch
 {
@@ -22,7 +19,7 @@ namespace Watch
             TimeLabel.Content = DateTime.Now.ToShortTimeString();
             // Runs on every tick, so a minimised window returns to Normal within about three
             // seconds. A maximised window is set back to Normal as well.
-            WatchWindow.WindowState = System.Windows.WindowState.Normal;
+            WatchWindow.WindowState = WindowState.Normal;
         }
 
         public MainWindow()
@@ -30,8 +27,8 @@ namespace Watch
             InitializeComponent();
             // The timer is only a local, but a started DispatcherTimer stays referenced by the
             // dispatcher, so it keeps ticking.
-            System.Windows.Threading.DispatcherTimer clockTimer = new System.Windows.Threading.DispatcherTimer();
-            clockTimer.Tick += new EventHandler(TimeTick);
+            DispatcherTimer clockTimer = new DispatcherTimer();
+            clockTimer.Tick += TimeTick;
             // With a three-second interval, the label can trail the real minute change by up to
             // three seconds.
             clockTimer.Interval = new TimeSpan(0, 0, 3);
@@ -118,7 +115,7 @@ namespace Watch
 
         private async void Window_StateChanged(object sender, EventArgs e)
         {
-            await System.Threading.Tasks.Task.Delay(1000);
+            await Task.Delay(1000);
         }
 
         private void Time_MouseDown(object sender, MouseButtonEventArgs e)
